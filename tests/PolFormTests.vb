@@ -1,0 +1,110 @@
+Imports System.IO
+Imports System.IO.Ports
+Imports System.Threading
+Imports Xunit
+
+' Drives PolForm as the program does: Show runs Load (ports made, workers started), Close removes
+' the ports. The tests of one class run one at a time, so only one form holds the ports.
+Public Class PolFormTests
+    Private ReadOnly form As New PolForm()
+
+    ' xunit resumes its own work through the test thread's context, which nothing pumps after a test.
+    Shared Sub New()
+        WindowsFormsSynchronizationContext.AutoInstall = False
+    End Sub
+
+    ' Serves the form's Invoke calls until the condition holds.
+    Private Shared Sub WaitFor(condition As Func(Of Boolean), what As String)
+        Dim deadline = DateTime.Now.AddSeconds(30)
+        Do Until condition()
+            Assert.True(DateTime.Now < deadline, "timed out waiting for " & what)
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop
+    End Sub
+
+    Private Shared Function OpenPort(name As String) As SerialPort
+        Dim port As New SerialPort(name, 57600) With {.NewLine = "]"}
+        port.Open()
+        Return port
+    End Function
+
+    Private Function Monitor() As String
+        Return form.Controls.Find("SerialMonitor", True)(0).Text
+    End Function
+
+    Private Function Framed(label As String) As Boolean
+        Return CType(form.Controls.Find(label, True)(0), Label).BorderStyle = BorderStyle.FixedSingle
+    End Function
+
+    ' Reads COM101 until the last whole status frame read is the one given.
+    Private Shared Sub WaitForFrame(status As SerialPort, frame As String)
+        Dim received = "", last = ""
+        WaitFor(Function()
+                    received &= status.ReadExisting()
+                    Dim frames = received.Split("]"c)
+                    received = frames(frames.Length - 1)
+                    If frames.Length > 1 Then last = frames(frames.Length - 2) & "]"
+                    Return last = frame
+                End Function, "status frame " & frame)
+    End Sub
+
+    Private Sub Command(commands As SerialPort, text As String, shown As String)
+        commands.Write(text)
+        WaitFor(Function() Monitor().Contains(shown & vbLf), shown)
+    End Sub
+
+    <Fact>
+    Public Sub StartConnectsAndSendsHomeStatus()
+        form.Show()
+        Try
+            WaitFor(Function() Monitor().Contains("Polarimeter Connected!"), "the connected message")
+            For Each name In {"COM100", "COM101", "COM102", "COM103"}
+                Assert.True(File.Exists(name), name)
+            Next
+            Using status = OpenPort("COM101")
+                WaitForFrame(status, "[R01011]")
+            End Using
+        Finally
+            form.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CommandsMoveThePlatesAndTheOpticalPath()
+        form.Show()
+        Try
+            Using commands = OpenPort("COM103"), status = OpenPort("COM101")
+                Command(commands, "V 2", "Recieved Valid Command: V 2")
+                Command(commands, "I 3", "Recieved Valid Command: I 3")
+                Assert.True(Framed("VHwpPosSecondLbl") AndAlso Framed("IHwpPosThirdLbl"))
+                WaitForFrame(status, "[R01000]")
+                Command(commands, "L 0", "Recieved Valid Command: L 0")
+                WaitForFrame(status, "[R10000]")
+                Command(commands, "H", "Recieved Valid Command: H")
+                WaitForFrame(status, "[R01011]")
+                Command(commands, "X 9", "Invalid Command: X 9")
+                Assert.True(Framed("OPopenLbl") AndAlso Framed("VHwpPosHomeLbl") AndAlso Framed("IHwpPosHomeLbl"))
+            End Using
+        Finally
+            form.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CloseRemovesThePorts()
+        form.Show()
+        WaitFor(Function() Monitor().Contains("Polarimeter Connected!"), "the connected message")
+        form.Close()
+        For Each name In {"COM100", "COM101", "COM102", "COM103"}
+            Assert.False(File.Exists(name), name)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub PositionsOutOfRangeAreInvalid()
+        Assert.Equal("Invalid Pos", form.ChangeVHWPPos(4))
+        Assert.Equal("Invalid Pos", form.ChangeIHWPPos(-1))
+        Assert.Equal("Invalid Pos", form.ChangeLAPos(3))
+    End Sub
+End Class
