@@ -12,8 +12,8 @@ Public Class PolForm
         'and therefore it must be read line by line until the end is reached.
         Dim Return_Value As String = ""
         Try
-            ' ReadLine blocks until "]" arrives or 10 seconds pass. On timeout, any text already
-            ' read is replaced by the error message.
+            ' ReadLine blocks until "]" arrives or 10 seconds pass. On timeout, the text read so far
+            ' is the result, or the error message when nothing was read.
             comOut.ReadTimeout = 10000
             While (True)
                 Dim Incoming As String = comOut.ReadLine()
@@ -25,7 +25,7 @@ Public Class PolForm
                 Return_Value += Incoming & vbCrLf
             End While
         Catch err As TimeoutException
-            Return_Value = "Error: Serial Port read timed out."
+            If Return_Value = "" Then Return_Value = "Error: Serial Port read timed out."
         End Try
         Return Return_Value
     End Function

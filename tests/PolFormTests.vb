@@ -49,6 +49,13 @@ Public Class PolFormTests
                 End Function, "status frame " & frame)
     End Sub
 
+    ' Shows the form and waits until its monitor has printed, so no worker waits on the form when
+    ' it closes.
+    Private Sub Start()
+        form.Show()
+        WaitFor(Function() Monitor().Contains("Polarimeter Connected!"), "the connected message")
+    End Sub
+
     Private Sub Command(commands As SerialPort, text As String, shown As String)
         commands.Write(text)
         WaitFor(Function() Monitor().Contains(shown & vbLf), shown)
@@ -56,9 +63,8 @@ Public Class PolFormTests
 
     <Fact>
     Public Sub StartConnectsAndSendsHomeStatus()
-        form.Show()
+        Start()
         Try
-            WaitFor(Function() Monitor().Contains("Polarimeter Connected!"), "the connected message")
             For Each name In {"COM100", "COM101", "COM102", "COM103"}
                 Assert.True(File.Exists(name), name)
             Next
@@ -72,7 +78,7 @@ Public Class PolFormTests
 
     <Fact>
     Public Sub CommandsMoveThePlatesAndTheOpticalPath()
-        form.Show()
+        Start()
         Try
             Using commands = OpenPort("COM103"), status = OpenPort("COM101")
                 Command(commands, "V 2", "Recieved Valid Command: V 2")
@@ -93,12 +99,25 @@ Public Class PolFormTests
 
     <Fact>
     Public Sub CloseRemovesThePorts()
-        form.Show()
-        WaitFor(Function() Monitor().Contains("Polarimeter Connected!"), "the connected message")
+        Start()
         form.Close()
         For Each name In {"COM100", "COM101", "COM102", "COM103"}
             Assert.False(File.Exists(name), name)
         Next
+    End Sub
+
+    <Fact>
+    Public Sub ReceiveSerialDataReturnsWhatArrivedOnTheThirdPair()
+        Start()
+        Try
+            Using sender = OpenPort("CNCA2"), receiver = OpenPort("CNCB2")
+                sender.Write("[R01011]")
+                Assert.Equal("[R01011" & vbCrLf, form.ReceiveSerialData(receiver))
+                Assert.Equal("Error: Serial Port read timed out.", form.ReceiveSerialData(receiver))
+            End Using
+        Finally
+            form.Close()
+        End Try
     End Sub
 
     <Fact>
