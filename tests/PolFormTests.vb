@@ -8,7 +8,8 @@ Imports Xunit
 Public Class PolFormTests
     Private ReadOnly form As New PolForm()
 
-    ' xunit resumes its own work through the test thread's context, which nothing pumps after a test.
+    ' Else the form installs its context on the test thread, xunit resumes its own work through it,
+    ' and nothing pumps it after a test.
     Shared Sub New()
         WindowsFormsSynchronizationContext.AutoInstall = False
     End Sub
