@@ -17,12 +17,11 @@ Public Class PolForm
             comOut.ReadTimeout = 10000
             While (True)
                 Dim Incoming As String = comOut.ReadLine()
-                'final portion of serial out recieved
-                If Incoming Is Nothing Then
+                Return_Value += Incoming & vbCrLf
+                'final portion of serial out recieved: nothing more is waiting to be read
+                If comOut.BytesToRead = 0 Then
                     Exit While
                 End If
-                'There is more serial out available to read
-                Return_Value += Incoming & vbCrLf
             End While
         Catch err As TimeoutException
             If Return_Value = "" Then Return_Value = "Error: Serial Port read timed out."
@@ -124,21 +123,21 @@ Public Class PolForm
     Public Sub RunCommandCom(command As String, permanent As Boolean)
 
         'Initializes Process
-        Dim p As Process = New Process
-        Dim s As ProcessStartInfo = New ProcessStartInfo
+        Using p As Process = New Process
+            Dim s As ProcessStartInfo = New ProcessStartInfo
 
-        'Sets Parameters 
-        s.Arguments = " " & If(permanent = True, "/K", "/C") & " " & command
-        ' "runas" asks for elevation, which setupc needs in order to install or remove port pairs.
-        s.Verb = "runas"
-        s.FileName = "cmd.exe"
-        p.StartInfo = s
-        'Begin Process 
-        p.Start()
+            'Sets Parameters 
+            s.Arguments = " " & If(permanent = True, "/K", "/C") & " " & command
+            ' "runas" asks for elevation, which setupc needs in order to install or remove port pairs.
+            s.Verb = "runas"
+            s.FileName = "cmd.exe"
+            p.StartInfo = s
+            'Begin Process 
+            p.Start()
 
-        'Wait for Process 
-        p.WaitForExit()
-
+            'Wait for Process 
+            p.WaitForExit()
+        End Using
 
     End Sub
     'A function that generates the COM port pairs
@@ -225,20 +224,23 @@ Public Class PolForm
             'Only add and remove messages, don't want to hangle user input
             If value IsNot "" Then
                 ' Remove("") drops only the first empty entry, so once a real message is queued
-                ' the empty placeholder is gone.
-                messageLst.Add(value)
-                messageLst.Remove("")
-                'Waits if a command doesnt exist and calls monitor
-                If messageLst.Item(0) = "" Then
-                    While MonitorWorker.IsBusy
-                        If MessageWorker.CancellationPending Then
-                            Exit While
-                        End If
-                    End While
+                ' the empty placeholder is gone. MessageWorker changes the list too, so each
+                ' change is made under its lock.
+                SyncLock messageLst
+                    messageLst.Add(value)
+                    messageLst.Remove("")
+                    'Waits if a command doesnt exist and calls monitor
+                    If messageLst.Item(0) = "" Then
+                        While MonitorWorker.IsBusy
+                            If MessageWorker.CancellationPending Then
+                                Exit While
+                            End If
+                        End While
 
-                    writeStr = ("No Messages")
-                    MonitorWorker.RunWorkerAsync()
-                End If
+                        writeStr = ("No Messages")
+                        MonitorWorker.RunWorkerAsync()
+                    End If
+                End SyncLock
             End If
             If CommandsWorker.CancellationPending Then
                 e.Cancel = True
@@ -397,20 +399,23 @@ Public Class PolForm
             'Only runs when a message is waiting
             If (messageLst.Item(0) <> "") Then
                 'Takes the message and sets a generic valid command message
-                Dim returnStr As String = messageLst.Item(0)
+                Dim returnStr As String
                 Dim resetStr As String = "Recieved Valid Command: "
-                ' Remove deletes only the first match, so an identical command queued behind this
-                ' one stays in the list.
-                messageLst.Remove(returnStr)
-                'Keeps an empty entry in the list when no message is left
-                Dim nextMsg As String
-                ' Item(0) throws when the list is empty. The catch puts back the empty entry that
-                ' the check at the top of the loop relies on.
-                Try
-                    nextMsg = messageLst.Item(0)
-                Catch ex As Exception
-                    messageLst.Add("")
-                End Try
+                SyncLock messageLst
+                    returnStr = messageLst.Item(0)
+                    ' Remove deletes only the first match, so an identical command queued behind
+                    ' this one stays in the list.
+                    messageLst.Remove(returnStr)
+                    'Keeps an empty entry in the list when no message is left
+                    Dim nextMsg As String
+                    ' Item(0) throws when the list is empty. The catch puts back the empty entry
+                    ' that the check at the top of the loop relies on.
+                    Try
+                        nextMsg = messageLst.Item(0)
+                    Catch ex As Exception
+                        messageLst.Add("")
+                    End Try
+                End SyncLock
                 'If Message is a H query everything back to reset
                 If returnStr = "H" Then
                     Me.Invoke(Sub() ChangeIHWPPos(0))

@@ -112,8 +112,11 @@ Public Class PolFormTests
         Start()
         Try
             Using sender = OpenPort("CNCA2"), receiver = OpenPort("CNCB2")
-                sender.Write("[R01011]")
-                Assert.Equal("[R01011" & vbCrLf, form.ReceiveSerialData(receiver))
+                sender.Write("[R01011][R01000]")
+                WaitFor(Function() receiver.BytesToRead = 16, "both frames")
+                Dim reading = Stopwatch.StartNew()
+                Assert.Equal("[R01011" & vbCrLf & "[R01000" & vbCrLf, form.ReceiveSerialData(receiver))
+                Assert.True(reading.Elapsed.TotalSeconds < 5, "read until the timeout")
                 Assert.Equal("Error: Serial Port read timed out.", form.ReceiveSerialData(receiver))
             End Using
         Finally
