@@ -16,8 +16,7 @@ Public Class PolForm
             ' is the result, or the error message when nothing was read.
             comOut.ReadTimeout = 10000
             While (True)
-                Dim Incoming As String = comOut.ReadLine()
-                Return_Value += Incoming & vbCrLf
+                Return_Value += comOut.ReadLine() & vbCrLf
                 'final portion of serial out recieved: nothing more is waiting to be read
                 If comOut.BytesToRead = 0 Then
                     Exit While
@@ -127,7 +126,7 @@ Public Class PolForm
             Dim s As ProcessStartInfo = New ProcessStartInfo
 
             'Sets Parameters 
-            s.Arguments = " " & If(permanent = True, "/K", "/C") & " " & command
+            s.Arguments = " " & If(permanent, "/K", "/C") & " " & command
             ' "runas" asks for elevation, which setupc needs in order to install or remove port pairs.
             s.Verb = "runas"
             s.FileName = "cmd.exe"
@@ -237,7 +236,7 @@ Public Class PolForm
                             End If
                         End While
 
-                        writeStr = ("No Messages")
+                        writeStr = "No Messages"
                         MonitorWorker.RunWorkerAsync()
                     End If
                 End SyncLock
@@ -254,8 +253,7 @@ Public Class PolForm
     'Worker which determines what output to give the GUI
     Private Sub OutputWorker_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles OutputWorker.DoWork
         'Establish serial connection for output port COM100
-        Dim byte_output_text As [Byte]() = Encoding.UTF8.GetBytes("[R11111]")
-        Dim int_output_buff As Integer = byte_output_text.Length
+        Dim byte_output_text As Byte() = Encoding.UTF8.GetBytes("[R11111]")
         Dim OutputSerial As SerialPort
         OutputSerial = New SerialPort()
         OutputSerial.BaudRate = 57600
@@ -263,7 +261,7 @@ Public Class PolForm
         OutputSerial.NewLine = "]"
         ' The buffer holds exactly one 8-byte frame, the length of "[R11111]"; every frame built
         ' below is also 8 characters.
-        OutputSerial.WriteBufferSize = int_output_buff
+        OutputSerial.WriteBufferSize = byte_output_text.Length
         OutputSerial.Open()
 
         While (1 = 1)
@@ -352,7 +350,7 @@ Public Class PolForm
                 OutputSerial.Write(outputStr)
             End If
 
-            If OutputWorker.CancellationPending = True Then
+            If OutputWorker.CancellationPending Then
                 e.Cancel = True
                 Exit While
             End If
@@ -407,14 +405,7 @@ Public Class PolForm
                     ' this one stays in the list.
                     messageLst.Remove(returnStr)
                     'Keeps an empty entry in the list when no message is left
-                    Dim nextMsg As String
-                    ' Item(0) throws when the list is empty. The catch puts back the empty entry
-                    ' that the check at the top of the loop relies on.
-                    Try
-                        nextMsg = messageLst.Item(0)
-                    Catch ex As Exception
-                        messageLst.Add("")
-                    End Try
+                    If messageLst.Count = 0 Then messageLst.Add("")
                 End SyncLock
                 'If Message is a H query everything back to reset
                 If returnStr = "H" Then
@@ -447,7 +438,7 @@ Public Class PolForm
                     End If
                 End While
 
-                writeStr = (resetStr)
+                writeStr = resetStr
                 MonitorWorker.RunWorkerAsync()
             End If
 
