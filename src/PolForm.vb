@@ -397,38 +397,38 @@ Public Class PolForm
             'Only runs when a message is waiting
             If (messageLst.Item(0) <> "") Then
                 'Takes the message and sets a generic valid command message
-                Dim returnStr As String
-                Dim resetStr As String = "Recieved Valid Command: "
+                Dim commandStr As String
+                Dim monitorStr As String = "Recieved Valid Command: "
                 SyncLock messageLst
-                    returnStr = messageLst.Item(0)
+                    commandStr = messageLst.Item(0)
                     ' Remove deletes only the first match, so an identical command queued behind
                     ' this one stays in the list.
-                    messageLst.Remove(returnStr)
+                    messageLst.Remove(commandStr)
                     'Keeps an empty entry in the list when no message is left
                     If messageLst.Count = 0 Then messageLst.Add("")
                 End SyncLock
                 'If Message is a H query everything back to reset
-                If returnStr = "H" Then
+                If commandStr = "H" Then
                     Me.Invoke(Sub() ChangeIHWPPos(0))
                     Me.Invoke(Sub() ChangeLAPos(1))
                     Me.Invoke(Sub() ChangeVHWPPos(0))
 
-                    resetStr = resetStr & returnStr
+                    monitorStr = monitorStr & commandStr
                     'If message is a V 0,1,2,3 selection moved deviced based on valid position given
-                ElseIf returnStr.Length > 2 AndAlso (returnStr(0) = "V" And (returnStr(2) = "0" Or returnStr(2) = "1" Or returnStr(2) = "2" Or returnStr(2) = "3")) Then
-                    Dim pos As Integer = Val(returnStr(2))
+                ElseIf commandStr.Length > 2 AndAlso (commandStr(0) = "V" And (commandStr(2) = "0" Or commandStr(2) = "1" Or commandStr(2) = "2" Or commandStr(2) = "3")) Then
+                    Dim pos As Integer = Val(commandStr(2))
                     Me.Invoke(Sub() ChangeVHWPPos(pos))
-                    resetStr = resetStr & returnStr
-                ElseIf returnStr.Length > 2 AndAlso (returnStr(0) = "I" And (returnStr(2) = "0" Or returnStr(2) = "1" Or returnStr(2) = "2" Or returnStr(2) = "3")) Then
-                    Dim pos As Integer = Val(returnStr(2))
+                    monitorStr = monitorStr & commandStr
+                ElseIf commandStr.Length > 2 AndAlso (commandStr(0) = "I" And (commandStr(2) = "0" Or commandStr(2) = "1" Or commandStr(2) = "2" Or commandStr(2) = "3")) Then
+                    Dim pos As Integer = Val(commandStr(2))
                     Me.Invoke(Sub() ChangeIHWPPos(pos))
-                    resetStr = resetStr & returnStr
-                ElseIf returnStr.Length > 2 AndAlso (returnStr(0) = "L" And (returnStr(2) = "0" Or returnStr(2) = "1" Or returnStr(2) = "2")) Then
-                    Dim pos As Integer = Val(returnStr(2))
+                    monitorStr = monitorStr & commandStr
+                ElseIf commandStr.Length > 2 AndAlso (commandStr(0) = "L" And (commandStr(2) = "0" Or commandStr(2) = "1" Or commandStr(2) = "2")) Then
+                    Dim pos As Integer = Val(commandStr(2))
                     Me.Invoke(Sub() ChangeLAPos(pos))
-                    resetStr = resetStr & returnStr
+                    monitorStr = monitorStr & commandStr
                 Else
-                    resetStr = "Invalid Command: " & returnStr
+                    monitorStr = "Invalid Command: " & commandStr
                 End If
                 ' RunWorkerAsync throws if MonitorWorker is still busy. writeStr is a single
                 ' shared slot, so it is overwritten only after the previous line has been printed.
@@ -438,7 +438,7 @@ Public Class PolForm
                     End If
                 End While
 
-                writeStr = resetStr
+                writeStr = monitorStr
                 MonitorWorker.RunWorkerAsync()
             End If
 
